@@ -1,0 +1,3 @@
+Partial Class Reg_MSCOMM
+
+End Class
