@@ -80,8 +80,8 @@ Public Class frmKonfiguration
                 MessageBox.Show("The device configuration can NOT be written in." + Chr(13) + Chr(10) + Chr(13) + Chr(10) + _
                     "The communication with the device is stopped.", "PELSARIA Terminal", _
                     MessageBoxButtons.OK, MessageBoxIcon.Information)
-            ElseIf frmTerminal.geraeteTyp <= frmTerminal.TypeOfDevice.PELSARIA_587b Then
-                ' Every TypeOfDevice value ordered at or before PELSARIA_587b is refused, so this
+            ElseIf frmTerminal.geraeteTyp <= frmTerminal.TYP.erkannt Then
+                ' Every TYP value ordered at or before erkannt is refused, so this
                 ' depends on the enum's order.
                 MessageBox.Show("The device configuration can NOT be written in." + Chr(13) + Chr(10) + Chr(13) + Chr(10) + _
                     "No device of the type 586a, 587a, 590 oder 591 was detected.", "PELSARIA Terminal", _
@@ -689,7 +689,7 @@ Public Class frmKonfiguration
             MessageBox.Show("The device configuration can NOT be read out." + Chr(13) + Chr(10) + Chr(13) + Chr(10) + _
                 "The communication with the device is stopped.", "PELSARIA Terminal", _
                 MessageBoxButtons.OK, MessageBoxIcon.Information)
-        ElseIf frmTerminal.geraeteTyp <= frmTerminal.TypeOfDevice.PELSARIA_587b Then
+        ElseIf frmTerminal.geraeteTyp <= frmTerminal.TYP.erkannt Then
             MessageBox.Show("The device configuration can NOT be read out." + Chr(13) + Chr(10) + Chr(13) + Chr(10) + _
                 "No device of the type 586a, 587a, 590 oder 591 was detected.", "PELSARIA Terminal", _
                 MessageBoxButtons.OK, MessageBoxIcon.Information)

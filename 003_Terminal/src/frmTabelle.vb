@@ -78,11 +78,11 @@ Public Class frmTabelle
         colort.ReadOnly = True
         tabelle.Columns.Add(colort)
         Select Case frmTerminal.geraeteTyp
-            Case frmTerminal.TYP.V30
+            Case frmTerminal.TYP.sf591
                 colort = New DataColumn("V in µl/h", GetType(Single))
-            Case frmTerminal.TYP.V50
+            Case frmTerminal.TYP.sf590
                 colort = New DataColumn("V in norm cm³/h", GetType(Single))
-            Case frmTerminal.TYP.Bar05, frmTerminal.TYP.Bar1
+            Case frmTerminal.TYP.sf586a, frmTerminal.TYP.sf586b
                 colort = New DataColumn("v in norm cm/s", GetType(Single))
             Case Else
                 colort = New DataColumn("?", GetType(Single))
@@ -103,6 +103,7 @@ Public Class frmTabelle
         ' style.
         tablestyle.MappingName = "Tabelle"
         tablestyle.RowHeaderWidth = 16
+        dgrTabelle.TableStyles.Add(tablestyle)
 
         columnstyl = tablestyle.GridColumnStyles(0)
         columnstyl.Width = 30
@@ -118,8 +119,6 @@ Public Class frmTabelle
         columnstyl.Width = 80
         columnstyl.Alignment = HorizontalAlignment.Center
         columnstyl = Nothing
-
-        dgrTabelle.TableStyles.Add(tablestyle)
 
     End Sub
 
@@ -154,8 +153,8 @@ Public Class frmTabelle
             Exit Sub
         End If
 
-        ' Types at or below Unbekannt mean no supported device was detected.
-        If frmTerminal.geraeteTyp <= frmTerminal.TYP.Unbekannt Then
+        ' Types at or below erkannt mean no supported device was detected.
+        If frmTerminal.geraeteTyp <= frmTerminal.TYP.erkannt Then
             MessageBox.Show("The calibration table can NOT be read out." & ControlChars.CrLf & ControlChars.CrLf & _
              "No device of the type 586a, 587a, 590 oder 591 was detected.", "PELSARIA Terminal", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
@@ -233,7 +232,7 @@ Public Class frmTabelle
             Exit Sub
         End If
 
-        If frmTerminal.geraeteTyp <= frmTerminal.TYP.Unbekannt Then
+        If frmTerminal.geraeteTyp <= frmTerminal.TYP.erkannt Then
             MessageBox.Show("The calibration table can NOT be written in." & ControlChars.CrLf & ControlChars.CrLf & _
              "No device of the type 586a, 587a, 590 oder 591 was detected.", "PELSARIA Terminal", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
