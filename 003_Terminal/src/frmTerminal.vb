@@ -884,9 +884,9 @@ Public Class frmTerminal
         isLeitungFrei = True
 
         ' A valid reply starts with ESC plus the echoed address. AndAlso keeps the Substring
-        ' within range. Anything else counts as no device, so callbacks must check geraeteTyp
-        ' before reading geraeteDatensatz.
-        If Not (geraeteAntwort.Length > adresse.Length AndAlso geraeteAntwort.Substring(0, 1 + adresse.Length) = Chr(27) & adresse) Then geraeteTyp = TYP.nichtErkannt
+        ' within range. Anything else counts as no device, unless the port could not be opened,
+        ' so callbacks must check geraeteTyp before reading geraeteDatensatz.
+        If geraeteTyp <> TYP.noComPort AndAlso Not (geraeteAntwort.Length > adresse.Length AndAlso geraeteAntwort.Substring(0, 1 + adresse.Length) = Chr(27) & adresse) Then geraeteTyp = TYP.nichtErkannt
 
         Select Case geraeteTyp
 
