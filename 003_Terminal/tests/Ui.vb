@@ -102,7 +102,10 @@ Friend Module Ui
                 Dim text As String = CStr(Feld(f, "msgbox_text"))
                 Meldungen.Add(text)
                 Dim knopf As String = Antwort(text)
-                CType(Feld(f, "buttons"), Button()).First(Function(b) b IsNot Nothing AndAlso b.Text.Replace("&", "") = knopf).PerformClick()
+                Dim knoepfe As Button() = CType(Feld(f, "buttons"), Button()).Where(Function(b) b IsNot Nothing).ToArray()
+                ' A message with OK alone gets OK.
+                If knoepfe.Length = 1 Then knopf = knoepfe(0).Text
+                knoepfe.First(Function(b) b.Text = knopf).PerformClick()
                 Return
             End If
         Next
