@@ -14,6 +14,8 @@ Friend Module Ui
     Friend Meldungen As New List(Of String)
     Friend Antwort As Func(Of String, String) = Function(text) "Yes"
     Friend Dateidialog As FileDialog
+    Private dialogTyp As Type
+    Private dialogSchritt As Action(Of Form)
     Friend DateiName As String
 
     Private ReadOnly auftraege As New System.Collections.Concurrent.BlockingCollection(Of Action)
@@ -50,7 +52,7 @@ Friend Module Ui
                           Next
                           fertig.Set()
                       End Sub)
-        If Not fertig.Wait(180000) Then Throw New TimeoutException("test thread")
+        If Not fertig.Wait(60000) Then Throw New TimeoutException("test thread")
         If fehler IsNot Nothing Then Throw New Exception(fehler.Message, fehler)
     End Sub
 
@@ -88,6 +90,24 @@ Friend Module Ui
         Return f
     End Function
 
+    ''' <summary>
+    ''' Opens a modal window and runs the steps in it; a window they leave open is closed.
+    ''' </summary>
+    Friend Sub ImDialog(Of T As Form)(ByVal oeffnen As Action, ByVal schritte As Action(Of T))
+        Dim fehler As Exception = Nothing
+        dialogTyp = GetType(T)
+        dialogSchritt = Sub(f)
+                            Try
+                                schritte(CType(f, T))
+                            Catch ex As Exception
+                                fehler = ex
+                            End Try
+                            If f.Visible Then f.Dispose()
+                        End Sub
+        oeffnen()
+        If fehler IsNot Nothing Then Throw New Exception(fehler.Message, fehler)
+    End Sub
+
     Private Function Feld(ByVal objekt As Object, ByVal name As String) As Object
         Dim typ As Type = objekt.GetType()
         While typ.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance) Is Nothing
@@ -97,6 +117,13 @@ Friend Module Ui
     End Function
 
     Private Sub Beobachten(ByVal sender As Object, ByVal e As EventArgs)
+        Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType() Is dialogTyp AndAlso f.Visible)
+        If dialogSchritt IsNot Nothing AndAlso dialog IsNot Nothing Then
+            Dim schritt As Action(Of Form) = dialogSchritt
+            dialogSchritt = Nothing
+            schritt(dialog)
+            Return
+        End If
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                 Dim text As String = CStr(Feld(f, "msgbox_text"))
