@@ -121,7 +121,13 @@ Friend Module Ui
         If dialogSchritt IsNot Nothing AndAlso dialog IsNot Nothing Then
             Dim schritt As Action(Of Form) = dialogSchritt
             dialogSchritt = Nothing
-            schritt(dialog)
+            ' A timer of its own runs the steps, as this one does not tick again until it returns.
+            Dim einmal As New System.Windows.Forms.Timer With {.Interval = 1}
+            AddHandler einmal.Tick, Sub()
+                                        einmal.Dispose()
+                                        schritt(dialog)
+                                    End Sub
+            einmal.Start()
             Return
         End If
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
