@@ -164,7 +164,6 @@ Friend Class Geraet
         Dim start As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Geraet.exe") & """ " & String.Join(" ", args))
         start.UseShellExecute = False
         start.RedirectStandardOutput = True
-        start.RedirectStandardError = False
         prozess = Process.Start(start)
         prozess.StandardOutput.ReadLine()
     End Sub
