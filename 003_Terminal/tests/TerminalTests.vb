@@ -48,7 +48,10 @@ Public Class TerminalTests
                            Warten(Function() f.lblZeile3.Text <> volumen)
                            ' The cursor stands on the step's "1", which every second reply blanks.
                            Dim gesehen As New HashSet(Of String)
-                           Warten(Function() gesehen.Add(f.lblZeile4.Text) AndAlso gesehen.Count = 2 OrElse gesehen.Count = 2)
+                           Warten(Function()
+                                      gesehen.Add(f.lblZeile4.Text)
+                                      Return gesehen.Count = 2
+                                  End Function)
                            Assert.Contains("step        0.10", gesehen)
                            Assert.Contains("step        0. 0", gesehen)
                        End Sub)

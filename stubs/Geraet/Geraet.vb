@@ -81,6 +81,18 @@ Public Class Geraet
     End Function
 
     ''' <summary>
+    ''' Flow, its share of the range and volume, as norm or operating values, in the chosen unit.
+    ''' </summary>
+    Private Function Volumenfelder(ByVal betrieb As Boolean) As String()
+        Dim q As Double = If(betrieb, Betriebsfluss, Fluss)
+        Dim v As Double = If(betrieb, volumen * (Temperatur + 273.15) / 273.15, volumen)
+        If literProMinute Then
+            Return {Feld(q * 1000 / 60, "0.00", "l/min"), Prozent(q, 100), Feld(v * 1000, "0.0", "l")}
+        End If
+        Return {Feld(q, "0.00", "m3/h"), Prozent(q, 100), Feld(v, "0.000", "m3")}
+    End Function
+
+    ''' <summary>
     ''' The reply to one command: its echo, then the fields split by backslashes.
     ''' </summary>
     Public Function Antwort(ByVal befehl As String) As String
@@ -91,12 +103,7 @@ Public Class Geraet
             Case "l"
                 Return "l" & Display()
             Case "n", "b"
-                Dim q As Double = If(befehl = "b", Betriebsfluss, Fluss)
-                Dim v As Double = If(befehl = "b", volumen * (Temperatur + 273.15) / 273.15, volumen)
-                If literProMinute Then
-                    Return befehl & String.Join("\", Feld(q * 1000 / 60, "0.00", "l/min"), Prozent(q, 100), Feld(v * 1000, "0.0", "l"))
-                End If
-                Return befehl & String.Join("\", Feld(q, "0.00", "m3/h"), Prozent(q, 100), Feld(v, "0.000", "m3"))
+                Return befehl & String.Join("\", Volumenfelder(befehl = "b"))
             Case "m"
                 Return "m" & String.Join("\", Feld(Fluss * dichte, "0.00", "kg/h"), Prozent(Fluss * dichte, 100 * dichte), Feld(masse, "0.000", "kg"))
             Case "s"
@@ -163,9 +170,9 @@ Public Class Geraet
         zeilen(0) = Typ.PadRight(6) & "P" & (seite + 1) & If(halten, "  HOLD", "   RUN")
         Select Case seite
             Case 0
-                Dim n As String = Antwort("n").Substring(1)
-                zeilen(1) = "Qn" & n.Split("\"c)(0)
-                zeilen(2) = "Vn" & n.Split("\"c)(2)
+                Dim felder As String() = Volumenfelder(False)
+                zeilen(1) = "Qn" & felder(0)
+                zeilen(2) = "Vn" & felder(2)
             Case 1
                 zeilen(1) = "Qm" & Feld(Fluss * dichte, "0.00", "kg/h")
                 zeilen(2) = "M " & Feld(masse, "0.000", "kg")
