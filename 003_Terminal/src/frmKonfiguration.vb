@@ -169,12 +169,12 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 frmTerminal.befehl(0) = "y:" + DisplaySprache
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                ' Find selects the device line with the same index. The callback
+                                ' ZeileAuswaehlen selects the device line with the same index. The callback
                                 ' set just above narrows that selection to the text after ":" and
-                                ' replaces it with the device's answer. Find has to run before
+                                ' replaces it with the device's answer. It has to run before
                                 ' SendeBufferSchreiben, and the wait below has to end before the
-                                ' next Find moves the selection.
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ' next one moves the selection.
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 ' The wait runs Application.DoEvents, so input and the Closing
@@ -192,7 +192,7 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 frmTerminal.befehl(0) = "x:" + Parameter.Trim.Substring(0, Parameter.Trim.IndexOf(" "))
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -207,7 +207,7 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 frmTerminal.befehl(0) = "f:" + Parameter.Trim
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -231,7 +231,7 @@ Public Class frmKonfiguration
                                 Parameter = CType(rtbKonfigFile.Lines(i + 3).Substring(index_1, rtbKonfigFile.Lines(i + 3).Length - index_1), String).Trim
                                 frmTerminal.befehl(0) = "d:" + Parameter
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenDichte
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -266,7 +266,7 @@ Public Class frmKonfiguration
                                 frmTerminal.befehl(0) = "d:" + Parameter + "\" + Dichte.Substring(0, Dichte.LastIndexOf(" ")) + "\" + C_fak
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenDichte
 
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -281,7 +281,7 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 frmTerminal.befehl(0) = "k:" + Parameter.Trim
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -296,7 +296,7 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 frmTerminal.befehl(0) = "i:" + Parameter.Trim
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -316,7 +316,7 @@ Public Class frmKonfiguration
                                 Parameter = CType(rtbKonfigFile.Lines(i + 1).Substring(index_1, rtbKonfigFile.Lines(i + 1).Length - index_1), String)
                                 frmTerminal.befehl(0) = "a:" + RTrim(Parameter)
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i + 1).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i + 1).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -334,7 +334,7 @@ Public Class frmKonfiguration
                                     frmTerminal.befehl(0) = "a#"
                                     frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis1
 
-                                    rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                    ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                     frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                     While Not frmTerminal.isLeitungFrei
@@ -360,7 +360,7 @@ Public Class frmKonfiguration
                                     If Parameter Like comp Then frmTerminal.befehl(0) = "ra"
                                 Next
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -392,7 +392,7 @@ Public Class frmKonfiguration
 
                                 Next
 
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -406,7 +406,7 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 frmTerminal.befehl(0) = "u:" + Parameter.Substring(Parameter.IndexOf(".") - 1, 4)
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -429,7 +429,7 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 If CType(Parameter.Trim, String) = "ON" Then frmTerminal.befehl(0) = "zne" Else frmTerminal.befehl(0) = "zna"
                                 frmTerminal.verarbeitung(0) = AddressOf ZaelerKonfigAuslesen
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -451,7 +451,7 @@ Public Class frmKonfiguration
                                 If CType(Parameter.Trim, String) = "ON" Then frmTerminal.befehl(0) = "zbe" Else frmTerminal.befehl(0) = "zba"
 
                                 frmTerminal.verarbeitung(0) = AddressOf ZaelerKonfigAuslesen
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -468,7 +468,7 @@ Public Class frmKonfiguration
                                 If CType(Parameter.Trim, String) = "ON" Then frmTerminal.befehl(0) = "zme" Else frmTerminal.befehl(0) = "zma"
 
                                 frmTerminal.verarbeitung(0) = AddressOf ZaelerKonfigAuslesen
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -484,7 +484,7 @@ Public Class frmKonfiguration
                                 ' "relay" from the answer.
                                 frmTerminal.befehl(0) = "z?"
                                 frmTerminal.verarbeitung(0) = AddressOf SchaltKontaktZustand
-                                rtbKonfigDevice.Find(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -616,7 +616,7 @@ Public Class frmKonfiguration
             End If
         Next
         If Counter > rtbKonfigDevice.Lines.Length - 1 Then Counter = 0
-        rtbKonfigDevice.Find(rtbKonfigDevice.Lines(Counter + 0).ToString)
+        ZeileAuswaehlen(rtbKonfigDevice.Lines(Counter + 0).ToString)
         SelectionStart = rtbKonfigDevice.SelectionStart
         SelectionLength = rtbKonfigDevice.SelectionLength
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
@@ -624,21 +624,21 @@ Public Class frmKonfiguration
         rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(2).ToString
         '--------------------------------------------------------------------------------------------------------
 
-        rtbKonfigDevice.Find(rtbKonfigDevice.Lines(Counter + 1).ToString)
+        ZeileAuswaehlen(rtbKonfigDevice.Lines(Counter + 1).ToString)
         SelectionStart = rtbKonfigDevice.SelectionStart
         SelectionLength = rtbKonfigDevice.SelectionLength
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
         rtbKonfigDevice.SelectionLength = SelectionLength - (rtbKonfigDevice.SelectionStart - SelectionStart)
         rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(0).ToString
 
-        rtbKonfigDevice.Find(rtbKonfigDevice.Lines(Counter + 2).ToString)
+        ZeileAuswaehlen(rtbKonfigDevice.Lines(Counter + 2).ToString)
         SelectionStart = rtbKonfigDevice.SelectionStart
         SelectionLength = rtbKonfigDevice.SelectionLength
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
         rtbKonfigDevice.SelectionLength = SelectionLength - (rtbKonfigDevice.SelectionStart - SelectionStart)
         rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(1).ToString
 
-        rtbKonfigDevice.Find(rtbKonfigDevice.Lines(Counter + 3).ToString)
+        ZeileAuswaehlen(rtbKonfigDevice.Lines(Counter + 3).ToString)
         SelectionStart = rtbKonfigDevice.SelectionStart
         SelectionLength = rtbKonfigDevice.SelectionLength
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
@@ -647,11 +647,19 @@ Public Class frmKonfiguration
 
     End Sub
 
+    ''' <summary>
+    ''' Selects the first place of the line in the device pane, as the callbacks expect. Mono's
+    ''' RichTextBox.Find returns the place without selecting it.
+    ''' </summary>
+    Private Sub ZeileAuswaehlen(ByVal zeile As String)
+        rtbKonfigDevice.Select(rtbKonfigDevice.Find(zeile), zeile.Length)
+    End Sub
+
     Private Sub KonfigEinspielenErgebnis()
         Dim SelectionStart As Integer = rtbKonfigDevice.SelectionStart
         Dim SelectionLength As Integer = rtbKonfigDevice.SelectionLength
         Dim Selectionindex As Integer = SelectionStart + SelectionLength
-        ' The selection from Find covers the whole line and is narrowed to the part after its
+        ' The selection from ZeileAuswaehlen covers the whole line and is narrowed to the part after its
         ' first ":". For example, start 100, length 33 and ":" at 127 give start 128 and length 33
         ' - 28 = 5, still ending at 133.
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
@@ -780,7 +788,7 @@ Public Class frmKonfiguration
             End While
 
             lfdNummer = lfdNummer + 1
-            rtbKonfigDevice.Text = rtbKonfigDevice.Text & Str(lfdNummer) & ". " & "analog range".PadRight(22) & ":"
+            rtbKonfigDevice.Text = rtbKonfigDevice.Text & Format(lfdNummer, "#") & ". " & "analog range".PadRight(22) & ":"
             frmTerminal.befehl(0) = "a?"
             frmTerminal.verarbeitung(0) = AddressOf AnalogAuslesen
             frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
@@ -1027,7 +1035,7 @@ Public Class frmKonfiguration
                 While sr.Peek >= 0
                     ' Every line is padded to 52 characters for the Substring(0, 4) key check and
                     ' the 51-character selection. A blank line becomes 52 spaces and gets key 0.
-                    rtbKonfigFile.Text = rtbKonfigFile.Text + sr.ReadLine.PadRight(52) + Chr(13)
+                    rtbKonfigFile.Text = rtbKonfigFile.Text + sr.ReadLine.PadRight(52) + Chr(13) + Chr(10)
                 End While
 
             Catch ex As Exception

@@ -12,8 +12,7 @@ Public Class Geraet
     Public ReadOnly Typ As String
     Public Fluss As Double = 12.5            ' norm volume flow in m3/h
     Public Temperatur As Double = 21.0       ' degrees C
-    Private ReadOnly firmware As String = "V2.10"
-    Private dichte As Double = 1.293         ' g/l
+    Public Firmware As String = "V2.10"
     Private durchmesser As Double = 100      ' mm
     Private volumen, masse As Double         ' m3 and kg
     Private ReadOnly uhr As Stopwatch = Stopwatch.StartNew()
@@ -29,6 +28,24 @@ Public Class Geraet
     Private ReadOnly neueTabelle As New Dictionary(Of Integer, Integer())
     Private neuerName As String
 
+    ' The configuration. Medium 48 is the own medium, whose density and C-factor can be set.
+    Private Shared ReadOnly Sprachen As String() = {"DEUTSCH", "ENGLISH", "FRANCE", "ESPANOL"}
+    Private sprache As Integer = 1
+    Private ReadOnly medien As New Dictionary(Of String, String()) From {
+        {"1", {"AIR", "1.293", "1.000"}}, {"2", {"NITROGEN", "1.250", "1.000"}},
+        {"3", {"ARGON", "1.784", "1.400"}}, {"48", {"OWN MEDIUM", "1.000", "1.000"}}}
+    Private mediumNr As String = "1"
+    Private flaeche As String = "78.54"
+    Private korrektur As String = "1.000"
+    Private mittelung As String = "10"
+    Private analogEnde As String = "100.0"
+    Private analog4mA As Boolean = True
+    Private relais As String = "locked"
+    Private zaehlimpuls As String = "0.01"
+    Private schleichmenge As String = "0.50"
+    Private ReadOnly offset As String = "0.00"
+    Private ReadOnly zaehler As New Dictionary(Of String, Boolean) From {{"n", True}, {"b", False}, {"m", True}}
+
     Public Sub New(ByVal adr As String, ByVal geraeteTyp As String)
         Adresse = adr
         Typ = geraeteTyp
@@ -39,9 +56,57 @@ Public Class Geraet
 
     Private ReadOnly Property TypText As String
         Get
-            Return "SF-" & Typ & " " & firmware
+            Return "SF-" & Typ & " " & Firmware
         End Get
     End Property
+
+    ''' <summary>
+    ''' The density in g/l of the chosen medium.
+    ''' </summary>
+    Private ReadOnly Property Dichte As Double
+        Get
+            Return Double.Parse(medien(mediumNr)(1), Inv)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' A counter's state, "1" or "0"; only a 586b has an operating volume counter.
+    ''' </summary>
+    Private Function Zaehlerfeld(ByVal art As String) As String
+        If art = "b" AndAlso Typ <> "586b" Then Return "not Implemented"
+        Return If(zaehler(art), "1", "0")
+    End Function
+
+    ''' <summary>
+    ''' The medium's fields: density, C-factor, name and its number in the media table.
+    ''' </summary>
+    Private Function Mediumfelder() As String
+        Return medien(mediumNr)(1) & " g/l\" & medien(mediumNr)(2) & "\" & medien(mediumNr)(0) & "\" & mediumNr
+    End Function
+
+    ''' <summary>
+    ''' Takes a setting "c:value". A colon in the first two characters of a reply marks an
+    ''' error, so the echo gives the command with "=" for its colon; the new value follows.
+    ''' </summary>
+    Private Function Einstellen(ByVal befehl As String) As String
+        Dim wert As String = befehl.Substring(2)
+        Dim felder As String() = wert.Split("\"c)
+        Select Case befehl.Substring(0, 1)
+            Case "y" : sprache = CInt(wert)
+            Case "x" : durchmesser = Double.Parse(wert, Inv)
+            Case "f" : flaeche = wert
+            Case "k" : korrektur = wert
+            Case "i" : mittelung = wert
+            Case "a" : analogEnde = wert
+            Case "r" : relais = wert
+            Case "u" : schleichmenge = wert
+            Case "d"
+                If felder.Length = 3 AndAlso felder(0) = "48" Then medien("48") = {medien("48")(0), felder(1), felder(2)}
+                If medien.ContainsKey(felder(0)) Then mediumNr = felder(0)
+                Return befehl.Replace(":", "=") & ":" & Mediumfelder()
+        End Select
+        Return befehl.Replace(":", "=") & ":" & Antwort(befehl.Substring(0, 1) & "?").Substring(2)
+    End Function
 
     ''' <summary>
     ''' Adds what flowed since the last look to the volume and the mass.
@@ -110,6 +175,46 @@ Public Class Geraet
                 Return "s" & Feld(Temperatur, "0.0", "C")
             Case "g"
                 Return "g" & String.Join("\", Feld(Geschwindigkeit, "0.0", "cm/s"), Prozent(Geschwindigkeit, 350))
+            Case "y?"
+                Return "y?" & Sprachen(sprache)
+            Case "x?"
+                Return "x?" & durchmesser.ToString(Inv) & " mm"
+            Case "f?"
+                Return "f?" & flaeche
+            Case "d?"
+                Return "d?" & Mediumfelder()
+            Case "k?"
+                Return "k?" & korrektur
+            Case "i?"
+                Return "i?" & mittelung
+            Case "a?", "a#"
+                If befehl = "a#" Then analog4mA = Not analog4mA
+                Return befehl & analogEnde & "\" & If(analog4mA, "1", "0")
+            Case "r?"
+                Return "r?" & relais
+            Case "ra"
+                relais = "locked"
+                Return "ra" & relais
+            Case "zi?"
+                Return "zi:" & zaehlimpuls
+            Case "zia"
+                zaehlimpuls = "locked"
+                Return "zia:0"
+            Case "u?"
+                Return "u?" & schleichmenge & " %"
+            Case "o?"
+                Return "o?" & offset
+            Case "z?"
+                Dim felder As New List(Of String) From {Zaehlerfeld("n"), Zaehlerfeld("m"), If(zaehlimpuls = "locked", "0", "1")}
+                If Typ = "586b" Then felder.Insert(1, Zaehlerfeld("b"))
+                Return "z?" & String.Join("\", felder)
+            Case "zne", "zna", "zbe", "zba", "zme", "zma"
+                Dim art As String = befehl.Substring(1, 1)
+                If Zaehlerfeld(art) <> "not Implemented" Then zaehler(art) = befehl.EndsWith("e")
+                Return befehl & ":" & Zaehlerfeld(art)
+            Case "n?", "b?", "m?"
+                If Zaehlerfeld(befehl.Substring(0, 1)) = "not Implemented" Then Return befehl & "not Implemented"
+                Return befehl & Antwort(befehl.Substring(0, 1)).Substring(1)
             Case "cp"
                 If neueTabelle.Count > 0 Then
                     tabelle = New List(Of Integer())
@@ -135,6 +240,11 @@ Public Class Geraet
         ElseIf befehl.StartsWith("kt:n\") Then
             neuerName = befehl.Substring(5)
             Return befehl
+        ElseIf befehl.StartsWith("zi:") Then
+            zaehlimpuls = befehl.Substring(3)
+            Return befehl
+        ElseIf befehl.Length > 1 AndAlso befehl.Substring(1, 1) = ":" Then
+            Return Einstellen(befehl)
         ElseIf befehl.StartsWith("kt:") Then
             Dim teile As String() = befehl.Substring(3).Split("\"c)
             neueTabelle(CInt(teile(0))) = New Integer() {CInt(teile(1)), CInt(teile(2))}
@@ -181,7 +291,7 @@ Public Class Geraet
                 zeilen(2) = "v " & Feld(Geschwindigkeit, "0.0", "cm/s")
             Case 3
                 zeilen(1) = tabellenName
-                zeilen(2) = "adr " & Adresse & " " & firmware
+                zeilen(2) = "adr " & Adresse & " " & Firmware
         End Select
         Dim stufe As String = schritt.ToString("0.00", Inv)
         zeilen(3) = "step " & stufe.PadLeft(11)

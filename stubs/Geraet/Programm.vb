@@ -1,7 +1,7 @@
 ' Stand-in for the flow meter, a device that can't be had here. It answers as COM port n: it
 ' listens on TCP port 20000 + n of this machine, where the terminal's serial control stand-in
 ' connects. Arguments: COM number, device address, device type, flow in m3/h, temperature in
-' degrees C (defaults 1, 00, 586a, 12.5, 21.0).
+' degrees C, firmware version (defaults 1, 00, 586a, 12.5, 21.0, V2.10).
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Globalization
@@ -15,6 +15,7 @@ Module Programm
         Dim geraet As New Geraet(If(args.Length > 1, args(1), "00"), If(args.Length > 2, args(2), "586a"))
         If args.Length > 3 Then geraet.Fluss = Double.Parse(args(3), CultureInfo.InvariantCulture)
         If args.Length > 4 Then geraet.Temperatur = Double.Parse(args(4), CultureInfo.InvariantCulture)
+        If args.Length > 5 Then geraet.Firmware = args(5)
         Dim listener As New TcpListener(IPAddress.Loopback, 20000 + port)
         listener.Start()
         Console.WriteLine("device " & geraet.Typ & " at address " & geraet.Adresse & " on COM" & port)
