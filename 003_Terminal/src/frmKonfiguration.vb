@@ -169,9 +169,9 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 frmTerminal.befehl(0) = "y:" + DisplaySprache
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                ' ZeileAuswaehlen selects the device line with the same index. The callback
-                                ' set just above narrows that selection to the text after ":" and
-                                ' replaces it with the device's answer. It has to run before
+                                ' ZeileAuswaehlen selects the device line with the same index. The
+                                ' callback set just above narrows that selection to the text after
+                                ' ":" and replaces it with the device's answer. It has to run before
                                 ' SendeBufferSchreiben, and the wait below has to end before the
                                 ' next one moves the selection.
                                 ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
@@ -659,8 +659,8 @@ Public Class frmKonfiguration
         Dim SelectionStart As Integer = rtbKonfigDevice.SelectionStart
         Dim SelectionLength As Integer = rtbKonfigDevice.SelectionLength
         Dim Selectionindex As Integer = SelectionStart + SelectionLength
-        ' The selection from ZeileAuswaehlen covers the whole line and is narrowed to the part after its
-        ' first ":". For example, start 100, length 33 and ":" at 127 give start 128 and length 33
+        ' The selection from ZeileAuswaehlen covers the whole line and is narrowed to the part
+        ' after its first ":". For example, start 100, length 33 and ":" at 127 give start 128 and length 33
         ' - 28 = 5, still ending at 133.
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
         rtbKonfigDevice.SelectionLength = SelectionLength - (rtbKonfigDevice.SelectionStart - SelectionStart)

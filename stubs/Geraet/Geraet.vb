@@ -70,10 +70,17 @@ Public Class Geraet
     End Property
 
     ''' <summary>
-    ''' A counter's state, "1" or "0"; only a 586b has an operating volume counter.
+    ''' Only a 586b has an operating volume counter.
+    ''' </summary>
+    Private Function HatZaehler(ByVal art As String) As Boolean
+        Return art <> "b" OrElse Typ = "586b"
+    End Function
+
+    ''' <summary>
+    ''' A counter's state, "1" or "0", or that the device has no such counter.
     ''' </summary>
     Private Function Zaehlerfeld(ByVal art As String) As String
-        If art = "b" AndAlso Typ <> "586b" Then Return "not Implemented"
+        If Not HatZaehler(art) Then Return "not Implemented"
         Return If(zaehler(art), "1", "0")
     End Function
 
@@ -103,7 +110,6 @@ Public Class Geraet
             Case "d"
                 If felder.Length = 3 AndAlso felder(0) = "48" Then medien("48") = {medien("48")(0), felder(1), felder(2)}
                 If medien.ContainsKey(felder(0)) Then mediumNr = felder(0)
-                Return befehl.Replace(":", "=") & ":" & Mediumfelder()
         End Select
         Return befehl.Replace(":", "=") & ":" & Antwort(befehl.Substring(0, 1) & "?").Substring(2)
     End Function
@@ -206,15 +212,16 @@ Public Class Geraet
                 Return "o?" & offset
             Case "z?"
                 Dim felder As New List(Of String) From {Zaehlerfeld("n"), Zaehlerfeld("m"), If(zaehlimpuls = "locked", "0", "1")}
-                If Typ = "586b" Then felder.Insert(1, Zaehlerfeld("b"))
+                If HatZaehler("b") Then felder.Insert(1, Zaehlerfeld("b"))
                 Return "z?" & String.Join("\", felder)
             Case "zne", "zna", "zbe", "zba", "zme", "zma"
                 Dim art As String = befehl.Substring(1, 1)
-                If Zaehlerfeld(art) <> "not Implemented" Then zaehler(art) = befehl.EndsWith("e")
+                If HatZaehler(art) Then zaehler(art) = befehl.EndsWith("e")
                 Return befehl & ":" & Zaehlerfeld(art)
             Case "n?", "b?", "m?"
-                If Zaehlerfeld(befehl.Substring(0, 1)) = "not Implemented" Then Return befehl & "not Implemented"
-                Return befehl & Antwort(befehl.Substring(0, 1)).Substring(1)
+                Dim art As String = befehl.Substring(0, 1)
+                If Not HatZaehler(art) Then Return befehl & Zaehlerfeld(art)
+                Return befehl & Antwort(art).Substring(1)
             Case "cp"
                 If neueTabelle.Count > 0 Then
                     tabelle = New List(Of Integer())
