@@ -386,9 +386,13 @@ Public Class Form1
         cFaktorGesamt = 0
         dichteGesamt = 0
 
-        ' Results are shown only when every row, the newest one included, has a gas chosen.
+        ' Results are shown only when every row, the newest one included, has a gas chosen from
+        ' the list, so that its labels hold the values. A name typed into the box fills no labels.
         ' Otherwise both fields are cleared.
         For Each a In cboArrayBezeichnung
+            If a.Text = "" Then alleMitBezeichnung = False
+        Next
+        For Each a In lblArrayCFaktor
             If a.Text = "" Then alleMitBezeichnung = False
         Next
 
@@ -464,7 +468,13 @@ Public Class Form1
             cboArrayBezeichnung(i).Text = cboArrayBezeichnung(i + 1).Text
             lblArrayCFaktor(i).Text = lblArrayCFaktor(i + 1).Text
             lblArrayDichte(i).Text = lblArrayDichte(i + 1).Text
+            ' The handler is detached so that the shares are checked once, after the shift, and
+            ' not against the half-shifted rows.
+            RemoveHandler txtArrayAnteil(i).TextChanged, _
+                AddressOf Me.txtAnteil_TextChanged
             txtArrayAnteil(i).Text = txtArrayAnteil(i + 1).Text
+            AddHandler txtArrayAnteil(i).TextChanged, _
+                       AddressOf Me.txtAnteil_TextChanged
         Next
 
         pnlGase.Controls.Remove(cboArrayBezeichnung(gasAnzahl))
@@ -472,6 +482,12 @@ Public Class Form1
         pnlGase.Controls.Remove(lblArrayDichte(gasAnzahl))
         pnlGase.Controls.Remove(txtArrayAnteil(gasAnzahl))
         pnlGase.Controls.Remove(btnArrayGasLoeschen(gasAnzahl))
+        cboArrayBezeichnung(gasAnzahl).Dispose()
+        lblArrayCFaktor(gasAnzahl).Dispose()
+        lblArrayDichte(gasAnzahl).Dispose()
+        txtArrayAnteil(gasAnzahl).Dispose()
+        btnArrayGasLoeschen(gasAnzahl).Font.Dispose()
+        btnArrayGasLoeschen(gasAnzahl).Dispose()
 
         ' This never goes below 0, because no delete button is visible while only one row exists.
         gasAnzahl -= 1
@@ -529,10 +545,13 @@ Public Class Form1
                         (100 - summeAnteile + CDbl(txtArrayAnteil(gasAnzahl).Text)).ToString()
         End If
 
+        ' When the edited row is the last one, its handler is attached once, not twice.
         AddHandler txtArrayAnteil(index).TextChanged, _
                    AddressOf Me.txtAnteil_TextChanged
-        AddHandler txtArrayAnteil(gasAnzahl).TextChanged, _
-                   AddressOf Me.txtAnteil_TextChanged
+        If index <> gasAnzahl Then
+            AddHandler txtArrayAnteil(gasAnzahl).TextChanged, _
+                       AddressOf Me.txtAnteil_TextChanged
+        End If
 
     End Sub
 End Class

@@ -30,6 +30,11 @@ Public Class Form1Tests
         Waehlen(f, 1, "Argon (Ar)")
         Assert.Equal("1.167", f.lblCFaktorGesamt.Text)
         Assert.Equal("1.5170", f.lblDichteGesamt.Text)
+        ' A name typed into the box, not chosen from the list, gives the row no values.
+        f.txtArrayAnteil(1).Text = "30"
+        f.cboArrayBezeichnung(2).Text = "Helium"
+        f.txtArrayAnteil(0).Text = "40"
+        Assert.Equal("", f.lblCFaktorGesamt.Text)
         f.Close()
     End Sub
 
@@ -68,6 +73,12 @@ Public Class Form1Tests
         f.btnArrayGasLoeschen(1).PerformClick()
         Assert.Equal("100", f.txtArrayAnteil(0).Text)
         Assert.False(f.btnArrayGasLoeschen(0).Visible)
+        ' A large share that moves up keeps its value.
+        f.txtArrayAnteil(0).Text = "10"
+        f.txtArrayAnteil(1).Text = "80"
+        f.txtArrayAnteil(2).Text = "5"
+        f.btnArrayGasLoeschen(0).PerformClick()
+        Assert.Equal({"80", "5", "15"}, f.txtArrayAnteil.Select(Function(t) t.Text))
         f.Close()
     End Sub
 
