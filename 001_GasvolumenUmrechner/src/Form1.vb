@@ -8,7 +8,7 @@ Public Class Form1
     Dim einheitVolumen, einheitTemperatur, einheitDruck, einheitGeschwindigkeit As Double
 
     Private Sub Form1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        Dim gra As Graphics = Me.CreateGraphics()
+        Dim gra As Graphics = e.Graphics
 
         ' These lines separate the input, result and velocity sections.
         gra.DrawLine(Pens.Black, 0, 130, Me.Width, 130)
