@@ -60,8 +60,9 @@ Public Class frmKonfiguration
                                       MessageBoxButtons.OK, _
                                       MessageBoxIcon.Information)
             e.Cancel = True
+        Else
+            frmTerminal.tmrDisplaySenden.Enabled = True
         End If
-        frmTerminal.tmrDisplaySenden.Enabled = True
     End Sub
 
 #End Region
@@ -142,8 +143,8 @@ Public Class frmKonfiguration
                                         .SelectionColor = Color.Black
                                     End With
 
-                                    ' The controls are restored here because Exit Sub bypasses the
-                                    ' reset at the end of the method.
+                                    ' The controls are restored here before Exit Sub; the Finally
+                                    ' below restores them as well.
                                     isBusy = False
                                     btnKonfigAuslesen.Enabled = True
                                     btnKonfigEinspielen.Enabled = True
@@ -543,16 +544,19 @@ Public Class frmKonfiguration
 
             End If
 
-            ' This is also reached after both refusal messages. An exception goes to the empty
-            ' Catch and skips this reset.
+        Catch ex As Exception
+            MessageBox.Show("The device configuration can NOT be written in." + Chr(13) + Chr(10) + Chr(13) + Chr(10) + _
+                ex.Message, "PELSARIA Terminal", _
+                MessageBoxButtons.OK, MessageBoxIcon.Information)
+
+        Finally
+            ' This is also reached after both refusal messages and after an exception.
             isBusy = False
             btnKonfigAuslesen.Enabled = True
             btnKonfigEinspielen.Enabled = True
             btnKonfigLaden.Enabled = True
             btnKonfigSpeichern.Enabled = True
             mnuFensterZu.Enabled = True
-
-        Catch ex As Exception
 
         End Try
     End Sub

@@ -129,9 +129,9 @@ Public Class frmTabelle
         If isBusy = True Then
             MessageBox.Show("Closing the window is only possible" & ControlChars.CrLf & "after ending of operation.", "PELSARIA Terminal", MessageBoxButtons.OK, MessageBoxIcon.Information)
             e.Cancel = True
+        Else
+            frmTerminal.tmrDisplaySenden.Enabled = True
         End If
-
-        frmTerminal.tmrDisplaySenden.Enabled = True
 
     End Sub
 
@@ -368,18 +368,22 @@ Public Class frmTabelle
             Dim outputFile As New System.IO.FileStream(svdSaveTabFile.FileName, IO.FileMode.Create)
             Dim sW As New System.IO.StreamWriter(outputFile)
 
-            For zeileI As Integer = 0 To tabelle.Rows.Count - 1
-                ' Empty cells are written as 0 and values as whole numbers. The file holds the
-                ' rows, the end marker, "*", then the name with ".tab", which is the layout
-                ' btnTabLaden_Click reads.
-                If IsDBNull(tabelle.Rows(zeileI)(1)) Then v = 0 Else v = CType(tabelle.Rows(zeileI)(1), Integer)
-                If IsDBNull(tabelle.Rows(zeileI)(2)) Then p = 0 Else p = CType(tabelle.Rows(zeileI)(2), Integer)
-                sW.WriteLine(CType(tabelle.Rows(zeileI)(0), String) & "\" & v.ToString & "\" & p.ToString)
-            Next
-            sW.WriteLine(tabelle.Rows.Count.ToString & "\" & "-1\-1")
-            sW.WriteLine("*")
-            sW.WriteLine(txtTabName.Text & ".tab")
-            sW.Close()
+            Try
+                For zeileI As Integer = 0 To tabelle.Rows.Count - 1
+                    ' Empty cells are written as 0 and values as whole numbers. The file holds the
+                    ' rows, the end marker, "*", then the name with ".tab", which is the layout
+                    ' btnTabLaden_Click reads.
+                    If IsDBNull(tabelle.Rows(zeileI)(1)) Then v = 0 Else v = CType(tabelle.Rows(zeileI)(1), Integer)
+                    If IsDBNull(tabelle.Rows(zeileI)(2)) Then p = 0 Else p = CType(tabelle.Rows(zeileI)(2), Integer)
+                    sW.WriteLine(CType(tabelle.Rows(zeileI)(0), String) & "\" & v.ToString & "\" & p.ToString)
+                Next
+                sW.WriteLine(tabelle.Rows.Count.ToString & "\" & "-1\-1")
+                sW.WriteLine("*")
+                sW.WriteLine(txtTabName.Text & ".tab")
+            Finally
+                ' The file is closed even when a value does not fit or a write fails.
+                sW.Close()
+            End Try
 
         End If
 

@@ -1127,12 +1127,12 @@ Public Class frmTerminal
                 geraeteTyp = TYP.sf586b
             End If
 
-            If geraeteTyp <> TYP.noComPort Then
-                FW_Version = "none"
-                ' Takes four characters starting at the first "V" or "v" in the type text, so "...
-                ' V2.10" gives "V2.1". The next lines need at least eight fields and replace the
-                ' maxima read above.
-                FW_Version = geraeteDatensatz(0).Substring(geraeteDatensatz(0).IndexOfAny("Vv".ToCharArray()), 4)
+            FW_Version = "none"
+            ' Takes four characters starting at the first "V" or "v" in the type text, so "...
+            ' V2.10" gives "V2.1"; a type text without one keeps "none". A reply with at least
+            ' eight fields gives the maxima that replace the ones read above.
+            If geraeteDatensatz(0) Like "*[Vv]???*" Then FW_Version = geraeteDatensatz(0).Substring(geraeteDatensatz(0).IndexOfAny("Vv".ToCharArray()), 4)
+            If geraeteDatensatz.Length > 7 Then
                 MaxGeschwindigkeit = geraeteDatensatz(7)
                 MaxVolumenStrom = geraeteDatensatz(2)
                 MaxMasseStrom = geraeteDatensatz(4)

@@ -167,6 +167,18 @@ Public Class KonfigurationTests
     End Sub
 
     <Fact>
+    Public Sub FehlerBeimEinspielenWirdGemeldet()
+        NachAuslesen(Sub(k)
+                         Laden(k, New Dictionary(Of Integer, String) From {{7, "80"}})
+                         k.btnKonfigEinspielen.PerformClick()
+                         Assert.StartsWith("The device configuration can NOT be written in." & vbCrLf & vbCrLf, Meldungen.Last())
+                         Assert.True(k.btnKonfigEinspielen.Enabled)
+                         k.mnuFensterZu.PerformClick()
+                         Assert.False(k.Visible)
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EigenesMediumBeiFirmwareMitNullWirdGemeldet()
         NachAuslesen(Sub(k)
                          Laden(k, New Dictionary(Of Integer, String) From {{9, "OWN MEDIUM"}, {10, "1.100 g/l"}, {11, "0.900"}, {12, "48"}})

@@ -27,6 +27,18 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
+    Public Sub TypOhneFirmwareVersion()
+        Using New Geraet("1", "00", "586a", "12.5", "21.0", "1.00")
+            Ausfuehren(Sub()
+                           Dim f As frmTerminal = Starten()
+                           Assert.Equal("A device was detected." & vbCrLf & vbCrLf & "Should the communication be started?", Meldungen(0))
+                           Assert.Equal("SF-586a 1.00", f.lblGeraeteTyp.Text)
+                           Assert.Equal("none", f.FW_Version)
+                       End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OhneGeraetIstNeinVorgewaehlt()
         Ausfuehren(Sub()
                        Dim f As frmTerminal = Starten("No")
