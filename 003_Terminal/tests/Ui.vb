@@ -47,6 +47,14 @@ Friend Module Ui
                           Catch ex As Exception
                               fehler = ex
                           End Try
+                          Try
+                              ' The communication stops and the last reply is awaited, so that no
+                              ' reply reaches a disposed terminal and starts its display timer again.
+                              frmTerminal.isKommunikationGestartet = False
+                              Warten(Function() frmTerminal.isLeitungFrei)
+                          Catch ex As Exception
+                              If fehler Is Nothing Then fehler = ex
+                          End Try
                           For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                               f.Dispose()
                           Next
