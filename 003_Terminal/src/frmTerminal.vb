@@ -716,9 +716,9 @@ Public Class frmTerminal
         Dim oneStepBackIndex As Integer
         Dim hinterster As Integer = sendeBuffer.GetUpperBound(0)
         Dim neuerBefehlAnzahl As Integer = befehl.GetLength(0)
-        Dim one As Integer
-        Dim two As Integer
-        Dim three As Integer
+        Dim i As Integer
+        Dim j As Integer
+        Dim k As Integer
 
         ' Any command other than a display poll or a type query pauses the display polling.
         ' AntwortBehandlung restarts it once the queue is empty.
@@ -727,10 +727,10 @@ Public Class frmTerminal
         If hinterster = -1 Then
             hinterster = neuerBefehlAnzahl - 1
             ReDim sendeBuffer(hinterster)
-            For one = 0 To hinterster
-                sendeBuffer(one).befehl = befehl(one)
-                sendeBuffer(one).verarbeitung = verarbeitung(one)
-                sendeBuffer(one).prioritaet = neuePrioritaet
+            For i = 0 To hinterster
+                sendeBuffer(i).befehl = befehl(i)
+                sendeBuffer(i).verarbeitung = verarbeitung(i)
+                sendeBuffer(i).prioritaet = neuePrioritaet
             Next
         Else
             ' Scans from the tail for the last entry whose priority is equal or higher. If the
@@ -742,13 +742,13 @@ Public Class frmTerminal
             ReDim Preserve sendeBuffer(hinterster)
             ' Shifts the tail right by neuerBefehlAnzahl, walking backwards so that no entry is
             ' overwritten before it has been moved.
-            For two = hinterster To oneStepBackIndex + neuerBefehlAnzahl Step -1
-                sendeBuffer(two) = sendeBuffer(two - neuerBefehlAnzahl)
+            For j = hinterster To oneStepBackIndex + neuerBefehlAnzahl Step -1
+                sendeBuffer(j) = sendeBuffer(j - neuerBefehlAnzahl)
             Next
-            For three = 0 To neuerBefehlAnzahl - 1
-                sendeBuffer(oneStepBackIndex + three).befehl = befehl(three)
-                sendeBuffer(oneStepBackIndex + three).verarbeitung = verarbeitung(three)
-                sendeBuffer(oneStepBackIndex + three).prioritaet = neuePrioritaet
+            For k = 0 To neuerBefehlAnzahl - 1
+                sendeBuffer(oneStepBackIndex + k).befehl = befehl(k)
+                sendeBuffer(oneStepBackIndex + k).verarbeitung = verarbeitung(k)
+                sendeBuffer(oneStepBackIndex + k).prioritaet = neuePrioritaet
             Next
         End If
 
@@ -772,20 +772,20 @@ Public Class frmTerminal
     ''' </summary>
     Private Sub SendeBufferLesen()
 
-        Dim one0 As Integer
-        Dim hintersterd As Integer = sendeBuffer.GetUpperBound(0)
+        Dim i As Integer
+        Dim hinterster As Integer = sendeBuffer.GetUpperBound(0)
 
         If isLeitungFrei Then
             befehlAktuell = sendeBuffer(0).befehl
             verarbeitungAktuell = sendeBuffer(0).verarbeitung
             BefehlSenden()
-            If hintersterd = 0 Then
+            If hinterster = 0 Then
                 SendeBufferLoeschen()
             Else
-                For one0 = 0 To hintersterd - 1
-                    sendeBuffer(one0) = sendeBuffer(one0 + 1)
+                For i = 0 To hinterster - 1
+                    sendeBuffer(i) = sendeBuffer(i + 1)
                 Next
-                ReDim Preserve sendeBuffer(hintersterd - 1)
+                ReDim Preserve sendeBuffer(hinterster - 1)
             End If
         End If
 
@@ -834,7 +834,7 @@ Public Class frmTerminal
 
         Dim answerString As String = ""
         Dim answerStringByte As New List(Of Byte)
-        Dim one As Integer
+        Dim i As Integer
 
         With comComm
             .InputMode = MSCommLib.InputModeConstants.comInputModeBinary
@@ -844,9 +844,9 @@ Public Class frmTerminal
                 answerStringByte.Add(CType(.Input(0), Byte))
             End While
 
-            For one = 0 To answerStringByte.Count - 1
-                answerString &= ChrW(CType(answerStringByte(one), Integer))
-            Next one
+            For i = 0 To answerStringByte.Count - 1
+                answerString &= ChrW(answerStringByte(i))
+            Next i
         End With
 
         geraeteAntwort &= answerString
@@ -876,7 +876,7 @@ Public Class frmTerminal
     ''' </summary>
     Private Sub AntwortBehandlung()
 
-        Dim pause As Integer
+        Dim doppelpunktPosition As Integer
         tmrEmpfangsAbbruch.Stop()
 
         If comComm.PortOpen Then comComm.PortOpen = False
@@ -919,9 +919,9 @@ Public Class frmTerminal
                 ' it is searched for F1 to F3. If none of these is found, systemFehler keeps its
                 ' previous value. The Substring(0, 2) calls here need at least two characters
                 ' left.
-                pause = geraeteAntwort.Substring(0, 2).IndexOf(":", 0)
-                If pause > -1 Then 'Fehlermeldung
-                    geraeteAntwort = geraeteAntwort.Substring(pause + 1)
+                doppelpunktPosition = geraeteAntwort.Substring(0, 2).IndexOf(":", 0)
+                If doppelpunktPosition > -1 Then 'Fehlermeldung
+                    geraeteAntwort = geraeteAntwort.Substring(doppelpunktPosition + 1)
                     If geraeteAntwort Like "*F1*" Then
                         systemFehler = SfEHLER.fehler1
                     ElseIf geraeteAntwort Like "*F2*" Then
@@ -996,8 +996,8 @@ Public Class frmTerminal
     Private Sub DisplayAntwortVerarbeitung()
 
         Static cursorOnOff As Boolean
-        Dim curserSpalte, cursorZeile As Byte
-        Dim [on] As Boolean
+        Dim cursorSpalte, cursorZeile As Byte
+        Dim cursorAn As Boolean
         Dim zeile As Short
         Dim spalte As Short
         Dim ascii As Integer
@@ -1052,13 +1052,13 @@ Public Class frmTerminal
             End If
 
             cursorZeile = geraeteDatensatz(DATENSATZcURSORzEILE)
-            curserSpalte = geraeteDatensatz(DATENSATZcURSORsPALTE)
-            [on] = geraeteDatensatz(DATENSATZcURSORoN)
+            cursorSpalte = geraeteDatensatz(DATENSATZcURSORsPALTE)
+            cursorAn = geraeteDatensatz(DATENSATZcURSORoN)
 
             ' The cursor blinks by blanking its cell on every second display reply while the
             ' device reports the cursor on.
-            If [on] And cursorOnOff Then
-                Mid(geraeteDatensatz(cursorZeile - 1), curserSpalte, 1) = " "
+            If cursorAn And cursorOnOff Then
+                Mid(geraeteDatensatz(cursorZeile - 1), cursorSpalte, 1) = " "
             End If
 
 
@@ -1095,7 +1095,7 @@ Public Class frmTerminal
 
     Private Sub GeraeteTypAntwortVerarbeitung()
 
-        Static gtAntwortVerarbeitungStatic As Boolean = True
+        Static isErsteTypAntwort As Boolean = True
 
         ' Field 0 holds the type text and field 1 the calibration table. A type text that matches
         ' no pattern below leaves geraeteTyp at erkannt.
@@ -1131,7 +1131,7 @@ Public Class frmTerminal
             ' Takes four characters starting at the first "V" or "v" in the type text, so "...
             ' V2.10" gives "V2.1"; a type text without one keeps "none". A reply with at least
             ' eight fields gives the maxima that replace the ones read above.
-            If geraeteDatensatz(0) Like "*[Vv]???*" Then FW_Version = geraeteDatensatz(0).Substring(geraeteDatensatz(0).IndexOfAny("Vv".ToCharArray()), 4)
+            If geraeteDatensatz(DATENSATZgERAETEtYP) Like "*[Vv]???*" Then FW_Version = geraeteDatensatz(DATENSATZgERAETEtYP).Substring(geraeteDatensatz(DATENSATZgERAETEtYP).IndexOfAny("Vv".ToCharArray()), 4)
             If geraeteDatensatz.Length > 7 Then
                 MaxGeschwindigkeit = geraeteDatensatz(7)
                 MaxVolumenStrom = geraeteDatensatz(2)
@@ -1141,8 +1141,8 @@ Public Class frmTerminal
         End If
 
         ' Only the first type reply, the one sent from Load, asks whether to start communication.
-        If gtAntwortVerarbeitungStatic Then
-            gtAntwortVerarbeitungStatic = False
+        If isErsteTypAntwort Then
+            isErsteTypAntwort = False
             KommunikationsFrage()
         End If
 
@@ -1345,7 +1345,7 @@ Public Class frmTerminal
 
     End Sub
 
-    Private Sub tmrLogger_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrSekundenTakt.Tick
+    Private Sub tmrSekundenTakt_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrSekundenTakt.Tick
 
         If Not logger1 Is Nothing Then logger1.SekundenEreignis()
 
@@ -1451,9 +1451,9 @@ Public Class frmTerminal
     Private Sub EinheitenErmitteln(ByRef strom As String, ByRef menge As String)
 
         If geraeteTyp > TYP.erkannt AndAlso systemFehler = SfEHLER.fehlerfrei Then
-            strom = geraeteDatensatz(DATENSATZsTROM).Substring(geraeteDatensatz(0).LastIndexOfAny(New Char() {" "c, "*"c}) + 1)
+            strom = geraeteDatensatz(DATENSATZsTROM).Substring(geraeteDatensatz(DATENSATZsTROM).LastIndexOfAny(New Char() {" "c, "*"c}) + 1)
             If menge <> "dummy" Then
-                menge = geraeteDatensatz(DATENSATZmENGE).Substring(geraeteDatensatz(2).LastIndexOfAny(New Char() {" "c, "*"c}) + 1)
+                menge = geraeteDatensatz(DATENSATZmENGE).Substring(geraeteDatensatz(DATENSATZmENGE).LastIndexOfAny(New Char() {" "c, "*"c}) + 1)
             End If
         Else
             strom = "?"
@@ -1601,8 +1601,8 @@ Public Class frmTerminal
         If geraeteTyp > TYP.nichtErkannt Then
 
             If systemFehler = SfEHLER.fehlerfrei Then
-                masseStromString = geraeteDatensatz(0)
-                masseString = geraeteDatensatz(2)
+                masseStromString = geraeteDatensatz(DATENSATZsTROM)
+                masseString = geraeteDatensatz(DATENSATZmENGE)
                 If masseStromString.IndexOf("*") > -1 Then
                     masseStromString = "overflow"
                 Else
