@@ -69,7 +69,6 @@ Public Class frmKonfiguration
 
 #Region "Einspielen"
     Private Sub KonfigurationEinspielen()
-        Dim index As Integer = 0
         ' One command and one callback per send; index 0 is overwritten for every step.
         ReDim frmTerminal.befehl(0)
         ReDim frmTerminal.verarbeitung(0)
@@ -99,22 +98,22 @@ Public Class frmKonfiguration
 
                 For i = 2 To rtbKonfigFile.Lines.Length - 1
                     'Nummerierung holen, ()falls dort nichts steht, dann ist es eine Leerzeile
-                    Dim index_temp As Integer
+                    Dim parameterNummer As Integer
                     ' The number before the first "." is the parameter key. It is the running
                     ' number written by KonfigurationAuslesen, so Case 1 to 15 depend on that line
                     ' order. Indented sub-lines and blank padded lines have four blank leading
                     ' characters and get key 0, which falls into Case Else. Substring(0, 4) relies
                     ' on the 52-character padding applied when a file is loaded or saved.
                     If rtbKonfigFile.Lines(i).Length > 0 AndAlso rtbKonfigFile.Lines(i).Substring(0, 4).Trim <> "" Then
-                        index_temp = rtbKonfigFile.Lines(i).Substring(0, rtbKonfigFile.Lines(i).IndexOf("."))
+                        parameterNummer = rtbKonfigFile.Lines(i).Substring(0, rtbKonfigFile.Lines(i).IndexOf("."))
                     Else
-                        index_temp = 0
+                        parameterNummer = 0
                     End If
 
-                    Dim index_1 As Integer = rtbKonfigFile.Lines(i).IndexOf(":") + 1
-                    Parameter = rtbKonfigFile.Lines(i).Substring(index_1, rtbKonfigFile.Lines(i).Length - index_1)
+                    Dim index As Integer = rtbKonfigFile.Lines(i).IndexOf(":") + 1
+                    Parameter = rtbKonfigFile.Lines(i).Substring(index, rtbKonfigFile.Lines(i).Length - index)
 
-                    Select Case index_temp
+                    Select Case parameterNummer
                         Case 1 'Versionscheck
 
                             If rtbKonfigDevice.Lines.Length > i Then
@@ -175,7 +174,7 @@ Public Class frmKonfiguration
                                 ' ":" and replaces it with the device's answer. It has to run before
                                 ' SendeBufferSchreiben, and the wait below has to end before the
                                 ' next one moves the selection.
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 ' The wait runs Application.DoEvents, so input and the Closing
@@ -193,7 +192,7 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 frmTerminal.befehl(0) = "x:" + Parameter.Trim.Substring(0, Parameter.Trim.IndexOf(" "))
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -208,7 +207,7 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 frmTerminal.befehl(0) = "f:" + Parameter.Trim
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -222,17 +221,17 @@ Public Class frmKonfiguration
                             ' layout written by MediumAuslesen, and line i + 3 holds the media
                             ' table number sent with "d:". Dichte and C_fak are read even when the
                             ' device pane is shorter.
-                            Dichte = CType(rtbKonfigFile.Lines(i + 1).Substring(rtbKonfigFile.Lines(i + 1).IndexOf(":") + 1), String).Trim
-                            C_fak = CType(rtbKonfigFile.Lines(i + 2).Substring(rtbKonfigFile.Lines(i + 2).IndexOf(":") + 1), String).Trim
+                            Dichte = rtbKonfigFile.Lines(i + 1).Substring(rtbKonfigFile.Lines(i + 1).IndexOf(":") + 1).Trim
+                            C_fak = rtbKonfigFile.Lines(i + 2).Substring(rtbKonfigFile.Lines(i + 2).IndexOf(":") + 1).Trim
 
                             If rtbKonfigDevice.Lines.Length > i + 3 Then
                                 'Laufindex im Kommandospeicher und
                                 'Kommando in den Sendebuffer schreiben
-                                index_1 = rtbKonfigFile.Lines(i + 3).IndexOf(":") + 1
-                                Parameter = CType(rtbKonfigFile.Lines(i + 3).Substring(index_1, rtbKonfigFile.Lines(i + 3).Length - index_1), String).Trim
+                                index = rtbKonfigFile.Lines(i + 3).IndexOf(":") + 1
+                                Parameter = rtbKonfigFile.Lines(i + 3).Substring(index, rtbKonfigFile.Lines(i + 3).Length - index).Trim
                                 frmTerminal.befehl(0) = "d:" + Parameter
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenDichte
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -251,23 +250,23 @@ Public Class frmKonfiguration
                             If Parameter = "48" And frmTerminal.FW_Version.Substring(3) = "0" Then
 
 
-                                If Not rtbKonfigFile.Lines(i + 1).ToString.Contains(rtbKonfigDevice.Lines(i + 1).ToString) Then
+                                If Not rtbKonfigFile.Lines(i + 1).Contains(rtbKonfigDevice.Lines(i + 1)) Then
                                     Meldungen.Add("density".PadRight(10) + ":" + Dichte)
                                 End If
 
-                                If Not rtbKonfigFile.Lines(i + 2).ToString.Contains(rtbKonfigDevice.Lines(i + 2).ToString) Then
+                                If Not rtbKonfigFile.Lines(i + 2).Contains(rtbKonfigDevice.Lines(i + 2)) Then
                                     Meldungen.Add("C-faktor".PadRight(10) + ":" + C_fak)
                                 End If
                             End If
 
 
-                            If CType(Parameter.Trim, String) = "48" And (Not frmTerminal.FW_Version.Substring(3) = "0") Then
+                            If Parameter.Trim = "48" And (Not frmTerminal.FW_Version.Substring(3) = "0") Then
 
                                 'rohrkonstante und MessstreckenNr uebertragn
                                 frmTerminal.befehl(0) = "d:" + Parameter + "\" + Dichte.Substring(0, Dichte.LastIndexOf(" ")) + "\" + C_fak
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenDichte
 
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -282,7 +281,7 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 frmTerminal.befehl(0) = "k:" + Parameter.Trim
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -297,7 +296,7 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 frmTerminal.befehl(0) = "i:" + Parameter.Trim
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -313,11 +312,11 @@ Public Class frmKonfiguration
                             If rtbKonfigDevice.Lines.Length > i + 1 Then
                                 'Laufindex im Kommandospeicher und
                                 'Kommando in den Sendebuffer schreiben
-                                index_1 = rtbKonfigFile.Lines(i + 1).IndexOf(":") + 1
-                                Parameter = CType(rtbKonfigFile.Lines(i + 1).Substring(index_1, rtbKonfigFile.Lines(i + 1).Length - index_1), String)
+                                index = rtbKonfigFile.Lines(i + 1).IndexOf(":") + 1
+                                Parameter = rtbKonfigFile.Lines(i + 1).Substring(index, rtbKonfigFile.Lines(i + 1).Length - index)
                                 frmTerminal.befehl(0) = "a:" + RTrim(Parameter)
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i + 1).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i + 1))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -329,13 +328,13 @@ Public Class frmKonfiguration
                             'Kommando in den Sendebuffer schreiben
                             If rtbKonfigDevice.Lines.Length > i Then
                                 ' "a#" is sent only when the range line in the file differs from
-                                ' the device line. KonfigEinspielenErgebnis1 then writes the
+                                ' the device line. KonfigEinspielenAnalogbereich then writes the
                                 ' resulting range from field 1 of the answer.
-                                If Not rtbKonfigFile.Lines(i).ToString.Contains(rtbKonfigDevice.Lines(i).ToString) Then
+                                If Not rtbKonfigFile.Lines(i).Contains(rtbKonfigDevice.Lines(i)) Then
                                     frmTerminal.befehl(0) = "a#"
-                                    frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis1
+                                    frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenAnalogbereich
 
-                                    ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                    ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                     frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                     While Not frmTerminal.isLeitungFrei
@@ -350,8 +349,8 @@ Public Class frmKonfiguration
                             If rtbKonfigDevice.Lines.Length > i Then
                                 'Laufindex im Kommandospeicher und
                                 'Kommando in den Sendebuffer schreiben
-                                index_1 = rtbKonfigFile.Lines(i).IndexOf(":") + 1
-                                Parameter = CType(rtbKonfigFile.Lines(i).Substring(index_1, rtbKonfigFile.Lines(i).Length - index_1), String).Trim
+                                index = rtbKonfigFile.Lines(i).IndexOf(":") + 1
+                                Parameter = rtbKonfigFile.Lines(i).Substring(index, rtbKonfigFile.Lines(i).Length - index).Trim
                                 frmTerminal.befehl(0) = "r:" + Parameter
                                 ' Like with no wildcard characters in comp acts as an equality
                                 ' test. Under Option Compare Binary it is case-sensitive, so
@@ -361,7 +360,7 @@ Public Class frmKonfiguration
                                     If Parameter Like comp Then frmTerminal.befehl(0) = "ra"
                                 Next
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -373,27 +372,27 @@ Public Class frmKonfiguration
                             If rtbKonfigDevice.Lines.Length > i Then
                                 'Laufindex im Kommandospeicher und
                                 'Kommando in den Sendebuffer schreiben
-                                index_1 = rtbKonfigFile.Lines(i).IndexOf(":") + 1
-                                Parameter = CType(rtbKonfigFile.Lines(i).Substring(index_1, rtbKonfigFile.Lines(i).Length - index_1), String).Trim
+                                index = rtbKonfigFile.Lines(i).IndexOf(":") + 1
+                                Parameter = rtbKonfigFile.Lines(i).Substring(index, rtbKonfigFile.Lines(i).Length - index).Trim
                                 frmTerminal.befehl(0) = "zi:" + Parameter
                                 For Each comp As String In locked
                                     If Parameter Like comp Then
                                         frmTerminal.befehl(0) = "zia"
                                         frmTerminal.verarbeitung(0) = AddressOf KonfigZaehlimpulsAus
-                                        ' index_1 is reused here as a flag. Once an entry of
+                                        ' index is reused here as a flag. Once an entry of
                                         ' locked has matched, 99 stops later non-matching entries
                                         ' from setting the callback back to
                                         ' KonfigEinspielenErgebnis. With an empty locked list no
                                         ' callback is set here, and verarbeitung(0) keeps the one
                                         ' from the previous command.
-                                        index_1 = 99
-                                    ElseIf index_1 <> 99 Then
+                                        index = 99
+                                    ElseIf index <> 99 Then
                                         frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
                                     End If
 
                                 Next
 
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -407,7 +406,7 @@ Public Class frmKonfiguration
                                 'Kommando in den Sendebuffer schreiben
                                 frmTerminal.befehl(0) = "u:" + Parameter.Substring(Parameter.IndexOf(".") - 1, 4)
                                 frmTerminal.verarbeitung(0) = AddressOf KonfigEinspielenErgebnis
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -419,7 +418,7 @@ Public Class frmKonfiguration
                             If rtbKonfigDevice.Lines.Length > i Then
                                 ' Offset is never sent. A differing value is listed in Meldungen
                                 ' for entry in the device menu.
-                                If Not rtbKonfigFile.Lines(i).ToString.Contains(rtbKonfigDevice.Lines(i).ToString) Then
+                                If Not rtbKonfigFile.Lines(i).Contains(rtbKonfigDevice.Lines(i)) Then
                                     Meldungen.Add("offset".PadRight(10) + ":" + LTrim(rtbKonfigFile.Lines(i).Substring(rtbKonfigFile.Lines(i).IndexOf(":") + 1)))
                                 End If
                             End If
@@ -428,9 +427,9 @@ Public Class frmKonfiguration
                             If rtbKonfigDevice.Lines.Length > i Then
                                 'Laufindex im Kommandospeicher und
                                 'Kommando in den Sendebuffer schreiben
-                                If CType(Parameter.Trim, String) = "ON" Then frmTerminal.befehl(0) = "zne" Else frmTerminal.befehl(0) = "zna"
-                                frmTerminal.verarbeitung(0) = AddressOf ZaelerKonfigAuslesen
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                If Parameter.Trim = "ON" Then frmTerminal.befehl(0) = "zne" Else frmTerminal.befehl(0) = "zna"
+                                frmTerminal.verarbeitung(0) = AddressOf ZaehlerKonfigAuslesen
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -446,13 +445,13 @@ Public Class frmKonfiguration
                             If rtbKonfigDevice.Lines.Length > i Then
                                 'Laufindex im Kommandospeicher und
                                 'Kommando in den Sendebuffer schreiben
-                                index_1 = rtbKonfigFile.Lines(i).IndexOf(":") + 1
-                                Parameter = rtbKonfigFile.Lines(i).Substring(index_1, rtbKonfigFile.Lines(i).Length - index_1)
+                                index = rtbKonfigFile.Lines(i).IndexOf(":") + 1
+                                Parameter = rtbKonfigFile.Lines(i).Substring(index, rtbKonfigFile.Lines(i).Length - index)
 
-                                If CType(Parameter.Trim, String) = "ON" Then frmTerminal.befehl(0) = "zbe" Else frmTerminal.befehl(0) = "zba"
+                                If Parameter.Trim = "ON" Then frmTerminal.befehl(0) = "zbe" Else frmTerminal.befehl(0) = "zba"
 
-                                frmTerminal.verarbeitung(0) = AddressOf ZaelerKonfigAuslesen
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                frmTerminal.verarbeitung(0) = AddressOf ZaehlerKonfigAuslesen
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -463,13 +462,13 @@ Public Class frmKonfiguration
                             If rtbKonfigDevice.Lines.Length > i Then
                                 'Laufindex im Kommandospeicher und
                                 'Kommando in den Sendebuffer schreiben
-                                index_1 = rtbKonfigFile.Lines(i).IndexOf(":") + 1
-                                Parameter = rtbKonfigFile.Lines(i).Substring(index_1, rtbKonfigFile.Lines(i).Length - index_1)
+                                index = rtbKonfigFile.Lines(i).IndexOf(":") + 1
+                                Parameter = rtbKonfigFile.Lines(i).Substring(index, rtbKonfigFile.Lines(i).Length - index)
 
-                                If CType(Parameter.Trim, String) = "ON" Then frmTerminal.befehl(0) = "zme" Else frmTerminal.befehl(0) = "zma"
+                                If Parameter.Trim = "ON" Then frmTerminal.befehl(0) = "zme" Else frmTerminal.befehl(0) = "zma"
 
-                                frmTerminal.verarbeitung(0) = AddressOf ZaelerKonfigAuslesen
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                frmTerminal.verarbeitung(0) = AddressOf ZaehlerKonfigAuslesen
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -485,7 +484,7 @@ Public Class frmKonfiguration
                                 ' "relay" from the answer.
                                 frmTerminal.befehl(0) = "z?"
                                 frmTerminal.verarbeitung(0) = AddressOf SchaltKontaktZustand
-                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i).ToString)
+                                ZeileAuswaehlen(rtbKonfigDevice.Lines(i))
                                 frmTerminal.frmTerminalInst.SendeBufferSchreiben(frmTerminal.PRIORITAET.niedrig)
 
                                 While Not frmTerminal.isLeitungFrei
@@ -512,8 +511,8 @@ Public Class frmKonfiguration
                                     "The parameters listed below could't transfered into the device, because there is no dialog defined in the interface spec." + Chr(13) +
                                     "Please restore these values using the device internal menue" + Chr(13) + Chr(13)
 
-                        For index_1 = 0 To Meldungen.Count - 1
-                            .Text += Meldungen(index_1).ToString + Chr(13)
+                        For index = 0 To Meldungen.Count - 1
+                            .Text += Meldungen(index).ToString + Chr(13)
                         Next
                         ' The heading is set large and red, the text below in Arial, and the
                         ' Meldungen list from 645 on in Courier so that the names padded to 10
@@ -587,7 +586,7 @@ Public Class frmKonfiguration
         End If
     End Sub
 
-    Private Sub ZaelerKonfigAuslesen()
+    Private Sub ZaehlerKonfigAuslesen()
         Dim SelectionStart As Integer = rtbKonfigDevice.SelectionStart
         Dim SelectionLength As Integer = rtbKonfigDevice.SelectionLength
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
@@ -598,11 +597,10 @@ Public Class frmKonfiguration
     Private Sub KonfigZaehlimpulsAus()
         Dim SelectionStart As Integer = rtbKonfigDevice.SelectionStart
         Dim SelectionLength As Integer = rtbKonfigDevice.SelectionLength
-        Dim Selectionindex As Integer = SelectionStart + SelectionLength
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
         rtbKonfigDevice.SelectionLength = SelectionLength - (rtbKonfigDevice.SelectionStart - SelectionStart)
         ' An answer of "0" to "zia" is shown as "locked"; any other answer is shown as "???".
-        If frmTerminal.geraeteDatensatz(0).ToString = "0" Then
+        If frmTerminal.geraeteDatensatz(0) = "0" Then
             rtbKonfigDevice.SelectedText = "locked"
         Else
             rtbKonfigDevice.SelectedText = "???"
@@ -615,39 +613,39 @@ Public Class frmKonfiguration
         Dim Counter As Integer
 
         For Counter = 4 To rtbKonfigDevice.Lines.Length
-            If rtbKonfigDevice.Lines(Counter).ToString.Contains(rtbKonfigDevice.SelectedText) Then
+            If rtbKonfigDevice.Lines(Counter).Contains(rtbKonfigDevice.SelectedText) Then
                 Exit For
             End If
         Next
         If Counter > rtbKonfigDevice.Lines.Length - 1 Then Counter = 0
-        ZeileAuswaehlen(rtbKonfigDevice.Lines(Counter + 0).ToString)
+        ZeileAuswaehlen(rtbKonfigDevice.Lines(Counter))
         SelectionStart = rtbKonfigDevice.SelectionStart
         SelectionLength = rtbKonfigDevice.SelectionLength
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
         rtbKonfigDevice.SelectionLength = SelectionLength - (rtbKonfigDevice.SelectionStart - SelectionStart)
-        rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(2).ToString
+        rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(2)
         '--------------------------------------------------------------------------------------------------------
 
-        ZeileAuswaehlen(rtbKonfigDevice.Lines(Counter + 1).ToString)
+        ZeileAuswaehlen(rtbKonfigDevice.Lines(Counter + 1))
         SelectionStart = rtbKonfigDevice.SelectionStart
         SelectionLength = rtbKonfigDevice.SelectionLength
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
         rtbKonfigDevice.SelectionLength = SelectionLength - (rtbKonfigDevice.SelectionStart - SelectionStart)
-        rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(0).ToString
+        rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(0)
 
-        ZeileAuswaehlen(rtbKonfigDevice.Lines(Counter + 2).ToString)
+        ZeileAuswaehlen(rtbKonfigDevice.Lines(Counter + 2))
         SelectionStart = rtbKonfigDevice.SelectionStart
         SelectionLength = rtbKonfigDevice.SelectionLength
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
         rtbKonfigDevice.SelectionLength = SelectionLength - (rtbKonfigDevice.SelectionStart - SelectionStart)
-        rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(1).ToString
+        rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(1)
 
-        ZeileAuswaehlen(rtbKonfigDevice.Lines(Counter + 3).ToString)
+        ZeileAuswaehlen(rtbKonfigDevice.Lines(Counter + 3))
         SelectionStart = rtbKonfigDevice.SelectionStart
         SelectionLength = rtbKonfigDevice.SelectionLength
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
         rtbKonfigDevice.SelectionLength = SelectionLength - (rtbKonfigDevice.SelectionStart - SelectionStart)
-        rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(3).ToString
+        rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(3)
 
     End Sub
 
@@ -662,15 +660,14 @@ Public Class frmKonfiguration
     Private Sub KonfigEinspielenErgebnis()
         Dim SelectionStart As Integer = rtbKonfigDevice.SelectionStart
         Dim SelectionLength As Integer = rtbKonfigDevice.SelectionLength
-        Dim Selectionindex As Integer = SelectionStart + SelectionLength
         ' The selection from ZeileAuswaehlen covers the whole line and is narrowed to the part
         ' after its first ":". For example, start 100, length 33 and ":" at 127 give start 128 and length 33
         ' - 28 = 5, still ending at 133.
         rtbKonfigDevice.SelectionStart = rtbKonfigDevice.Text.IndexOf(":", SelectionStart, SelectionLength) + 1
         rtbKonfigDevice.SelectionLength = SelectionLength - (rtbKonfigDevice.SelectionStart - SelectionStart)
-        rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(0).ToString
+        rtbKonfigDevice.SelectedText = frmTerminal.geraeteDatensatz(0)
     End Sub
-    Private Sub KonfigEinspielenErgebnis1()
+    Private Sub KonfigEinspielenAnalogbereich()
 
         Dim SelectionStart As Integer = rtbKonfigDevice.SelectionStart
         Dim SelectionLength As Integer = rtbKonfigDevice.SelectionLength
@@ -716,7 +713,6 @@ Public Class frmKonfiguration
             rtbKonfigDevice.SelectionColor = Color.Black
             rtbKonfigDevice.Text = rtbKonfigDevice.Text + "date: " + Format(Now(), "Medium Date") + Chr(13) + Chr(10) + "   ~" + Chr(13) + Chr(10) + Chr(13) + Chr(10) + Str(lfdNummer) + ". " + "device".PadRight(22) + ":"
 
-            Dim index As Integer
 
             frmTerminal.befehl(0) = "?"
             frmTerminal.verarbeitung(0) = AddressOf VersionAuslesen
@@ -987,11 +983,11 @@ Public Class frmKonfiguration
     ''' An answer containing "Implement" gives "not usable" and "1" gives "ON"; every other value
     ''' gives "OFF".
     ''' </summary>
-    Private Function on_off(ByVal i As String) As String
-        If i Like "*Implement*" Then
+    Private Function on_off(ByVal wert As String) As String
+        If wert Like "*Implement*" Then
             on_off = "not usable"
         Else
-            If i = "1" Then
+            If wert = "1" Then
                 on_off = "ON"
             Else
                 on_off = "OFF"
@@ -1017,9 +1013,6 @@ Public Class frmKonfiguration
 
     Private Sub btnKonfigLaden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKonfigLaden.Click
         Dim antwort As DialogResult
-        Dim ZeilenCounter As Integer = 0 'Schleifenzähler der Parameterorgien
-        Dim ZeichenCounter As Integer = 0 'Schleifenzähler für die Zeichen in eine Paramterzeile
-        Dim index As Integer = 0
 
         With opdOpenCfgFile
             .Title = "loading calibration table"
@@ -1057,8 +1050,8 @@ Public Class frmKonfiguration
         End If
     End Sub
 
-    Private Sub btnCfgSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKonfigSpeichern.Click
-        Dim ob As DialogResult
+    Private Sub btnKonfigSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKonfigSpeichern.Click
+        Dim antwort As DialogResult
 
         With svdSaveCfgFile
             .Title = "Save Configuration"
@@ -1066,10 +1059,10 @@ Public Class frmKonfiguration
             .FileName = CfgFileName + ".cfg"
             .InitialDirectory = Environment.CurrentDirectory
             .Filter = "PELSARIA-586 Tabellen (*.cfg)|"
-            ob = .ShowDialog
+            antwort = .ShowDialog
         End With
 
-        If ob = DialogResult.OK Then
+        If antwort = DialogResult.OK Then
             ' FileMode.Create overwrites an existing file.
             Dim fs As New FileStream(svdSaveCfgFile.FileName, FileMode.Create)
             Dim sw As New StreamWriter(fs)
@@ -1117,13 +1110,13 @@ Public Class frmKonfiguration
                     ' 8. correction factor      :1.000" needs ":1.000" in the file line. A line
                     ' without such a ":" must occur whole after trimming.
                     If Not rtbKonfigDevice.Lines(x).IndexOf(":") > 0 Then
-                        If rtbKonfigFile.Lines(x).ToString.Contains(CType(rtbKonfigDevice.Lines(x).Trim, String)) Then
+                        If rtbKonfigFile.Lines(x).Contains(rtbKonfigDevice.Lines(x).Trim) Then
                             rtbKonfigFile.SelectionBackColor = Color.LightGreen
                         Else
                             rtbKonfigFile.SelectionBackColor = Color.LightCoral
                         End If
                     Else
-                        If rtbKonfigFile.Lines(x).ToString.Contains(CType(rtbKonfigDevice.Lines(x).Substring(rtbKonfigDevice.Lines(x).IndexOf(":")).Trim, String)) Then
+                        If rtbKonfigFile.Lines(x).Contains(rtbKonfigDevice.Lines(x).Substring(rtbKonfigDevice.Lines(x).IndexOf(":")).Trim) Then
                             rtbKonfigFile.SelectionBackColor = Color.LightGreen
                         Else
                             rtbKonfigFile.SelectionBackColor = Color.LightCoral
