@@ -69,27 +69,27 @@ Public Class frmTabelle
     End Sub
     Private Sub DataGridFormatieren()
 
-        Dim colort As DataColumn
+        Dim spalte As DataColumn
         Dim currencyManage As CurrencyManager
         Dim tablestyle As DataGridTableStyle
-        Dim columnstyl As DataGridColumnStyle
+        Dim spaltenStil As DataGridColumnStyle
 
-        colort = New DataColumn("no", GetType(Integer))
-        colort.ReadOnly = True
-        tabelle.Columns.Add(colort)
+        spalte = New DataColumn("no", GetType(Integer))
+        spalte.ReadOnly = True
+        tabelle.Columns.Add(spalte)
         Select Case frmTerminal.geraeteTyp
             Case frmTerminal.TYP.sf591
-                colort = New DataColumn("V in µl/h", GetType(Single))
+                spalte = New DataColumn("V in µl/h", GetType(Single))
             Case frmTerminal.TYP.sf590
-                colort = New DataColumn("V in norm cm³/h", GetType(Single))
+                spalte = New DataColumn("V in norm cm³/h", GetType(Single))
             Case frmTerminal.TYP.sf586a, frmTerminal.TYP.sf586b
-                colort = New DataColumn("v in norm cm/s", GetType(Single))
+                spalte = New DataColumn("v in norm cm/s", GetType(Single))
             Case Else
-                colort = New DataColumn("?", GetType(Single))
+                spalte = New DataColumn("?", GetType(Single))
         End Select
-        tabelle.Columns.Add(colort)
-        colort = New DataColumn("P in µW", GetType(Single))
-        tabelle.Columns.Add(colort)
+        tabelle.Columns.Add(spalte)
+        spalte = New DataColumn("P in µW", GetType(Single))
+        tabelle.Columns.Add(spalte)
 
         dgrTabelle.DataSource = tabelle
 
@@ -105,24 +105,24 @@ Public Class frmTabelle
         tablestyle.RowHeaderWidth = 16
         dgrTabelle.TableStyles.Add(tablestyle)
 
-        columnstyl = tablestyle.GridColumnStyles(0)
-        columnstyl.Width = 30
-        columnstyl.Alignment = HorizontalAlignment.Center
-        columnstyl = Nothing
+        spaltenStil = tablestyle.GridColumnStyles(0)
+        spaltenStil.Width = 30
+        spaltenStil.Alignment = HorizontalAlignment.Center
+        spaltenStil = Nothing
 
-        columnstyl = tablestyle.GridColumnStyles(1)
-        columnstyl.Width = 85
-        columnstyl.Alignment = HorizontalAlignment.Center
-        columnstyl = Nothing
+        spaltenStil = tablestyle.GridColumnStyles(1)
+        spaltenStil.Width = 85
+        spaltenStil.Alignment = HorizontalAlignment.Center
+        spaltenStil = Nothing
 
-        columnstyl = tablestyle.GridColumnStyles(2)
-        columnstyl.Width = 80
-        columnstyl.Alignment = HorizontalAlignment.Center
-        columnstyl = Nothing
+        spaltenStil = tablestyle.GridColumnStyles(2)
+        spaltenStil.Width = 80
+        spaltenStil.Alignment = HorizontalAlignment.Center
+        spaltenStil = Nothing
 
     End Sub
 
-    Private Sub frmKonfiguration_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmTabelle_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         ' Closing is refused while a command sequence is queued, since its handlers still write
         ' into this form's table and controls.
